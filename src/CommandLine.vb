@@ -10,7 +10,7 @@ Public Class CommandLine
                 ' Limit 2 keeps later "=" in the value: "a=b=c" gives key "a", value "b=c". A
                 ' repeated name keeps its last value.
                 items = Split(s, "=", 2)
-                If items.Length = 2 Then getArgs(items(0)) = items(1)
+                If items.Length = 2 Then getArgs.Item(items(0)) = items(1)
             Next s
         End If
     End Function

@@ -452,6 +452,7 @@ ErrorHandler:
         ' The name in column 0 is remembered on entry so a later edit can rename from the old
         ' name. It stays Nothing or "" on a new row.
         m_lastCol0 = ""
+        If m_currentGroup Is Nothing And m_currentTable Is Nothing Then Return
         Dim g As Group
         Dim key As String
         If m_currentGroup IsNot Nothing Then
@@ -606,6 +607,8 @@ ErrorHandler:
 
     'responds to a value being deleted by the user
     Private Sub m_dataGrid_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles m_dataGrid.UserDeletedRow
+        ' An empty row (the new * row that Mono drops) holds nothing to remove.
+        If CStr(e.Row.Cells(0).Value) = "" Then Return
         'set dirty flag
         m_changed = True
 
