@@ -107,6 +107,7 @@ Public Class Form1
         m_noGroup = New Group
         m_groups = New Dictionary(Of String, Group)
         m_tables = New Dictionary(Of String, Table)
+        m_currentTable = Nothing
 
         'set change flag to false
         m_changed = False
@@ -250,8 +251,9 @@ Public Class Form1
         '11a. if no groups then load blank group: for error state
         If m_groups.Count > 0 Then
             If m_noGroup.isEmpty Then
-                Dim key = CStr(m_groupBox.Items(0))
-                showGroup(key)
+                ' Selecting the first entry shows it as the list's selection handler does, table or
+                ' group.
+                m_groupBox.SelectedIndex = 0
             Else
                 showGroup(m_noGroup)
             End If
