@@ -506,10 +506,12 @@ ErrorHandler:
         ' Clears the red colour a previous cellError may have set on this cell.
         m_dataGrid.CurrentCell.Style.ForeColor = Color.Black
         m_status.Text = ""
+        ' EditedFormattedValue is what was typed: Mono reads the cells of the new (*) row as empty
+        ' until its edit has ended.
         If m_currentTable Is Nothing Then
 
-            Dim value As String = m_dataGrid.Rows(e.RowIndex).Cells(1).Value
-            Dim key As String = m_dataGrid.Rows(e.RowIndex).Cells(0).Value
+            Dim value As String = m_dataGrid.Rows(e.RowIndex).Cells(1).EditedFormattedValue
+            Dim key As String = m_dataGrid.Rows(e.RowIndex).Cells(0).EditedFormattedValue
             If e.ColumnIndex = 1 Then
                 If key <> "" Then
                     m_currentGroup.changeValue(key, value)
@@ -528,7 +530,7 @@ ErrorHandler:
             Return
         End If
 
-        Dim cellvalue As String = m_dataGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value
+        Dim cellvalue As String = m_dataGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).EditedFormattedValue
 
         If m_currentTable.singleGroupFormat <> "" Then
 
@@ -623,6 +625,14 @@ ErrorHandler:
         End If
 
 
+    End Sub
+
+    'Mono's Delete key removes the selected rows without raising UserDeletedRow, as .NET's does
+    Private Sub m_dataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_dataGrid.KeyDown
+        If e.KeyCode <> Keys.Delete OrElse Type.GetType("Mono.Runtime") Is Nothing Then Return
+        For Each row As DataGridViewRow In m_dataGrid.SelectedRows
+            If Not row.IsNewRow Then m_dataGrid_UserDeletedRow(sender, New DataGridViewRowEventArgs(row))
+        Next
     End Sub
 
     Private Sub cellError(ByVal msg As String)

@@ -170,7 +170,7 @@ Public Class Table
         Dim success As Boolean = False
         ' i > 0 leaves at least one character in the table name. "Row12" gives "Row" and 12, while
         ' "123" gives "1" and 23.
-        While i > 0 And Char.IsDigit(groupName(i))
+        While i > 0 AndAlso Char.IsDigit(groupName(i))
             success = True
             i -= 1
         End While
