@@ -378,6 +378,9 @@ ErrorHandler:
             m_dataGrid.Rows(rowIndex).Cells(1).Value = g.getValue(key)
         Next
         m_dataGrid.AutoResizeColumns()
+        ' Mono entered the first cell while its row was still empty; with no current cell, clicking
+        ' a cell enters it anew and remembers its name.
+        m_dataGrid.CurrentCell = Nothing
         m_description.Text = g.comment
         m_dataGridReady = True
     End Sub
@@ -445,6 +448,7 @@ ErrorHandler:
         End If
 
         m_dataGrid.AutoResizeColumns()
+        m_dataGrid.CurrentCell = Nothing
         m_description.Text = table.comment
         m_dataGridReady = True
     End Sub
