@@ -631,7 +631,7 @@ ErrorHandler:
 
     End Sub
 
-    'Mono's Delete key removes the selected rows without raising UserDeletedRow, as .NET's does
+    'Mono's Delete key removes the selected rows without raising UserDeletedRow, which .NET's raises itself
     Private Sub m_dataGrid_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_dataGrid.KeyDown
         If e.KeyCode <> Keys.Delete OrElse Type.GetType("Mono.Runtime") Is Nothing Then Return
         For Each row As DataGridViewRow In m_dataGrid.SelectedRows
