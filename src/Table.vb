@@ -87,7 +87,7 @@ Public Class Table
             comment = group.comment
         End If
         If m_groups.ContainsKey(group.name) Then
-            msg = "Error: group: " & group.name & " already exists"
+            Return "Error: group: " & group.name & " already exists"
         End If
         Dim tableName As String = ""
         Dim tableRow As Integer
@@ -96,8 +96,8 @@ Public Class Table
         Else
             msg = "Error: " & group.name & " is not a valid table row name"
         End If
-        ' The checks only set the message, and the group is still added. A duplicate name makes
-        ' Add throw.
+        ' The name checks only set the message, and the group is still added. A duplicate name is
+        ' returned above without adding it.
         m_groups.Add(group.name, group)
         Return msg
     End Function

@@ -96,7 +96,8 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub FirstSectionOfATableIsShownAsItsTable()
-        LoadText("[Row1]" & vbLf & "x=1" & vbLf & "[Row2]" & vbLf & "x=2" & vbLf)
+        ' A repeated section leaves the table's first one in its place.
+        LoadText("[Row1]" & vbLf & "x=1" & vbLf & "[Row2]" & vbLf & "x=2" & vbLf & "[Row1]" & vbLf & "x=3" & vbLf)
 
         Assert.Equal("[Row#]", m_form.m_gridLabel.Text)
         Assert.Equal({"Row1", "Row2"}, Column(0))
