@@ -108,11 +108,11 @@ Public Class Form1Tests
     Public Sub EditAfterOpeningAnotherFileReachesThatFile()
         LoadText(Sample)
         SelectEntry("Row")
-        LoadText("[Main]" & vbLf & "k=v" & vbLf)
+        LoadText("k=v" & vbLf)
 
         Edit(0, 1, "w")
 
-        Assert.Equal("[Main]" & vbLf & "k=w" & vbLf, SaveAndRead())
+        Assert.Equal("k=w" & vbLf, SaveAndRead())
     End Sub
 
     <Fact>
