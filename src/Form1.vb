@@ -315,6 +315,8 @@ Public Class Form1
         Return
 ErrorHandler:
         m_dataGridReady = True
+        ' Nothing was saved, so the changes still count as unsaved.
+        m_changed = True
         ' file is Nothing if CreateText itself failed.
         If file IsNot Nothing Then
             file.Close()
@@ -714,7 +716,8 @@ ErrorHandler:
         Select Case response
             Case Windows.Forms.DialogResult.Yes
                 saveIni(m_iniFile)
-                Return True
+                ' A failed save leaves the changes unsaved, and the action stops.
+                Return Not m_changed
 
             Case Windows.Forms.DialogResult.No
                 Return True

@@ -116,6 +116,22 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub FailedSaveKeepsTheEditsUnsaved()
+        LoadText(Sample)
+        SelectEntry("Main")
+        Edit(0, 1, "bye")
+        Directory.CreateDirectory(m_file & ".temp")
+
+        ' The error is shown, then reloading asks to save the changes, and the closed prompt cancels.
+        m_form.m_saveButton.PerformClick()
+        Assert.Equal(2, m_errors.RemoveAll(Function(e) e.StartsWith("Dialog: ")))
+        Assert.Equal({"bye", "10"}, Column(1))
+
+        Directory.Delete(m_file & ".temp")
+        Assert.Equal(Sample.Replace("hello", "bye"), SaveAndRead())
+    End Sub
+
+    <Fact>
     Public Sub PlainSectionEditsAreSaved()
         LoadText(Sample)
         SelectEntry("Main")
