@@ -567,6 +567,13 @@ ErrorHandler:
         'if cellvale is the top left cell then change the group name
         'else set the value in currentGroup
         If e.ColumnIndex = 0 Then
+            ' A name that is taken is refused and the old one put back, as adding or renaming onto
+            ' it would drop one of the two groups.
+            If cellvalue <> m_lastCol0 AndAlso m_groups.ContainsKey(cellvalue) Then
+                m_dataGrid.Rows(e.RowIndex).Cells(0).Value = m_lastCol0
+                cellError("Error: group: " & cellvalue & " already exists")
+                Return
+            End If
             'if lastcolo0 empty then add a group
             '  otherwise rename the top colulmn entry to lastcolo0.
             '  its a new value so add

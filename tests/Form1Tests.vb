@@ -165,6 +165,21 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub NumberedTableRefusesANameThatIsTaken()
+        LoadText(Sample)
+        SelectEntry("Row")
+
+        Edit(1, 0, "Row1")
+        Assert.Equal("Error: group: Row1 already exists", m_form.m_status.Text)
+        Assert.Equal({"Row1", "Row2"}, Column(0))
+        Edit(2, 0, "Row2")
+        Assert.Equal("Error: group: Row2 already exists", m_form.m_status.Text)
+        Assert.Equal({"Row1", "Row2", Nothing}, Column(0))
+
+        Assert.Equal(Sample, SaveAndRead())
+    End Sub
+
+    <Fact>
     Public Sub FormatTableEditsAreSaved()
         LoadText(Sample)
         SelectEntry("Points")
