@@ -527,9 +527,10 @@ ErrorHandler:
 
             If e.ColumnIndex = 0 Then
                 If key <> "" Then
-                    ' m_lastCol0 still holds the name from CellEnter, so changeKey can find the
-                    ' entry to rename.
+                    ' m_lastCol0 holds the name from CellEnter or from the last rename, so changeKey
+                    ' can find the entry to rename.
                     m_currentGroup.changeKey(m_lastCol0, key)
+                    m_lastCol0 = key
                 End If
             End If
 
@@ -600,6 +601,7 @@ ErrorHandler:
                 Next
                 m_groups = groups
                 m_currentTable.changeRowName(m_lastCol0, cellvalue)
+                m_lastCol0 = cellvalue
             End If
 
 

@@ -77,7 +77,7 @@ Public Class Group
             Dim row As Integer
             ' Walks back over trailing "=" lines so the new key lands after the last real key. For
             ' keys a, b, =;x it goes in at index 2.
-            For row = m_keys.Count - 1 To 1 Step -1
+            For row = m_keys.Count - 1 To 0 Step -1
                 If CStr(m_keys(row)(0)) <> "=" Then Exit For
             Next row
             row += 1
