@@ -98,9 +98,7 @@ Public Class Form1
         End If
 
 
-        '1. close the datagrid
-        '2. clear the groupbox
-        '3. reset loaded files
+        'close the datagrid, clear the list and reset loaded files
 
         m_dataGrid.Rows.Clear()
         m_groupBox.Items.Clear()
@@ -115,7 +113,7 @@ Public Class Form1
         m_iniFile = fileName
 
 
-        '4. open file, exit on error
+        'open file, exit on error
         Dim file As StreamReader
         Try
             file = System.IO.File.OpenText(fileName)
@@ -134,18 +132,12 @@ Public Class Form1
         ' filled, so loading is not counted as a change.
         m_dataGridReady = False
         Do While file.Peek() <> -1
-            '6. read line, if empty continue
             Dim line = file.ReadLine()
 
             If line.Length > 0 Then
-                '7. if first char is [ then begin new group
-                '8. if first char is ; then comment
-                '9. if neither add to current group
-                '9a, if no current group then create one with empty string name
-
                 Dim first = line.Chars(0)
                 If first = "["c Then
-                    '7. if first char is [ then begin new group
+                    'if first char is [ then begin new group
                     line = line.Trim()
                     currentGroup = New Group
                     ' The trimmed header is assumed to end in "]": "[Main]" gives "Main", and
@@ -193,7 +185,7 @@ Public Class Form1
                         m_groupBox.Items.Add(groupName)
                     End If
                 ElseIf first = ";"c Then
-                    '8. if first char is ; then comment
+                    'if first char is ; then comment
                     If rowComment <> "" Then
                         rowComment += vbCrLf
                     End If
@@ -204,10 +196,9 @@ Public Class Form1
                         rowFormat = line.Substring(8).Trim()
                     End If
                 Else
-                    '9. if neither add to current group
+                    'if neither add to current group
                     If currentGroup Is Nothing Then
                         Continue Do
-                        '9a, if no current group then create one with empty string name
                     End If
                     Dim split = Strings.Split(line, "=", 2)
                     Dim key = split(0)
@@ -226,12 +217,11 @@ Public Class Form1
                 End If
 
             Else
-                '5. empty line, add a blank entry to the current group
+                'empty line, add a blank entry to the current group
                 currentGroup.addValue("=", "", rowComment)
                 rowComment = ""
                 rowFormat = ""
             End If
-            '10. loop: go to 6
         Loop
 
         ' Columns are worked out only after every group has been added, so they cover all rows of
@@ -247,8 +237,8 @@ Public Class Form1
             m_groupBox.Items.Insert(0, m_noGroupName)
         End If
 
-        '11. load first group into datagrid, 
-        '11a. if no groups then load blank group: for error state
+        'load first group into datagrid,
+        'if no groups then load blank group: for error state
         If m_groups.Count > 0 Then
             If m_noGroup.isEmpty Then
                 ' Selecting the first entry shows it as the list's selection handler does, table or
@@ -260,7 +250,7 @@ Public Class Form1
         Else
             showGroup(m_noGroup)
         End If
-        '12. dataGrid is edited by user, with groups populating
+        'dataGrid is edited by user, with groups populating
         m_dataGridReady = True
         file.Close()
         m_status.Text = "Showing " + m_iniFile
@@ -431,11 +421,11 @@ ErrorHandler:
                 Next
             Next
         Else
-            '1 create rows
+            'create rows
             For Each g In table.getGroups()
 
                 rowIndex = m_dataGrid.Rows.Add()
-                '2 assign subkey value for the group
+                'assign subkey value for the group
                 m_dataGrid.Rows(rowIndex).Cells(0).Value = g.name
 
                 For Each key In g.keys
