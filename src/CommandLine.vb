@@ -4,7 +4,7 @@ Public Class CommandLine
         getArgs = New Dictionary(Of String, String)
         Dim args() As String = System.Environment.GetCommandLineArgs()
 
-        If args.GetLength(0) > 1 Then
+        If args.Length > 1 Then
             Dim s As String
             For Each s In args
                 ' Limit 2 keeps later "=" in the value: "a=b=c" gives key "a", value "b=c". A

@@ -168,7 +168,7 @@ Public Class Form1
                         ' When the name is read as a table row, the group is listed under its
                         ' table's name instead of its own. Only the first group of each table adds
                         ' the table to the list.
-                        parsedTable = Iniedit.Table.parseTableRow(groupName, tableName, 0)
+                        parsedTable = Table.parseTableRow(groupName, tableName, 0)
                         If parsedTable Then
                             If Not m_tables.ContainsKey(tableName) Then
                                 m_tables(tableName) = New Table
@@ -361,7 +361,7 @@ ErrorHandler:
                 Continue For
             End If
 
-            If CStr(key.Chars(0)) = "=" Then
+            If key.Chars(0) = "="c Then
                 Continue For
             End If
 
@@ -396,7 +396,7 @@ ErrorHandler:
         m_dataGrid.Columns.Clear()
 
         For Each col In table.columns
-            rowIndex = m_dataGrid.Columns.Add(col, col)
+            m_dataGrid.Columns.Add(col, col)
         Next
 
         'only for a single table row
@@ -405,7 +405,7 @@ ErrorHandler:
                 If key.Length = 0 Then
                     Continue For
                 End If
-                If CStr(key.Chars(0)) = "=" Then
+                If key.Chars(0) = "="c Then
                     Continue For
                 End If
 

@@ -78,7 +78,7 @@ Public Class Group
             ' Walks back over trailing "=" lines so the new key lands after the last real key. For
             ' keys a, b, =;x it goes in at index 2.
             For row = m_keys.Count - 1 To 0 Step -1
-                If CStr(m_keys(row)(0)) <> "=" Then Exit For
+                If m_keys(row)(0) <> "="c Then Exit For
             Next row
             row += 1
             m_keys.Insert(row, newKey)
@@ -136,7 +136,7 @@ Public Class Group
                     s &= ";" & t & vbNewLine
                 End If
                 ' Raw lines are written without the "=" marker and without a value.
-                If CStr(m_keys(i)(0)) = "=" Then
+                If m_keys(i)(0) = "="c Then
                     s &= m_keys(i).Substring(1) & vbNewLine
                 Else
                     s &= m_keys(i) & "=" & m_values(i) & vbNewLine

@@ -155,10 +155,7 @@ Public Class Table
             For Each g As Group In m_groups.Values()
                 For Each s In g.keys
                     If s.Length <> 0 Then
-                        If CStr(s(0)) = "=" Then
-                        Else
-                            If Not m_columns.Contains(s) Then m_columns.Add(s)
-                        End If
+                        If s(0) <> "="c AndAlso Not m_columns.Contains(s) Then m_columns.Add(s)
                     End If
                 Next s
             Next g
