@@ -14,8 +14,8 @@ Public Class Form1
     Private m_currentGroup As Group = Nothing
     Private m_currentTable As Table = Nothing
 
-    'used to alert if changes were made
-    Private m_dataGridReady = False
+    'false while the grid is filled from code, so its events are not taken as edits
+    Private m_dataGridReady As Boolean = False
 
     'used to remember last valued, during edit events.
     Private m_lastCol0 As String = ""
@@ -315,7 +315,7 @@ ErrorHandler:
         Return
     End Sub
 
-    'responds to value being changed by the user
+    'shows the group or table selected in the list
     Private Sub m_groupBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_groupBox.SelectedIndexChanged
         If m_groupBox.SelectedItem Is Nothing Then
             Return
@@ -445,7 +445,7 @@ ErrorHandler:
         m_dataGridReady = True
     End Sub
 
-    'reset rowComment whenever cell is entered
+    'shows the description of the entry whose cell is entered
     Private Sub m_dataGrid_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles m_dataGrid.CellEnter
         ' The name in column 0 is remembered on entry so a later edit can rename from the old
         ' name. It stays Nothing or "" on a new row.

@@ -115,7 +115,7 @@ Public Class Group
         If i < 0 Then Return ""
         Return m_comments(i)
     End Function
-    Public Function ToIniString()
+    Public Function ToIniString() As String
         Dim s As String = ""
         Dim t As String = ""
         Dim i As Integer
