@@ -32,7 +32,7 @@ Partial Class Form1
         Me.KeyColumn = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.value = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.m_gridLabel = New System.Windows.Forms.Label
-        Me.m_groupBox = New System.Windows.Forms.ListBox
+        Me.m_groupList = New System.Windows.Forms.ListBox
         Me.m_menu = New System.Windows.Forms.MenuStrip
         Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.OpenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -129,14 +129,14 @@ Partial Class Form1
         Me.m_gridLabel.TabIndex = 2
         Me.m_gridLabel.Text = "Label1"
         '
-        'm_groupBox
+        'm_groupList
         '
-        Me.m_groupBox.FormattingEnabled = True
-        Me.m_groupBox.ItemHeight = 16
-        Me.m_groupBox.Location = New System.Drawing.Point(12, 32)
-        Me.m_groupBox.Name = "m_groupBox"
-        Me.m_groupBox.Size = New System.Drawing.Size(172, 436)
-        Me.m_groupBox.TabIndex = 0
+        Me.m_groupList.FormattingEnabled = True
+        Me.m_groupList.ItemHeight = 16
+        Me.m_groupList.Location = New System.Drawing.Point(12, 32)
+        Me.m_groupList.Name = "m_groupList"
+        Me.m_groupList.Size = New System.Drawing.Size(172, 436)
+        Me.m_groupList.TabIndex = 0
         '
         'm_menu
         '
@@ -190,7 +190,7 @@ Partial Class Form1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(794, 728)
         Me.Controls.Add(Me.m_gridLabel)
-        Me.Controls.Add(Me.m_groupBox)
+        Me.Controls.Add(Me.m_groupList)
         Me.Controls.Add(Me.m_dataGrid)
         Me.Controls.Add(Me.m_debug)
         Me.Controls.Add(Me.Label10)
@@ -219,7 +219,7 @@ Partial Class Form1
     Friend WithEvents KeyColumn As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents value As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents m_gridLabel As System.Windows.Forms.Label
-    Friend WithEvents m_groupBox As System.Windows.Forms.ListBox
+    Friend WithEvents m_groupList As System.Windows.Forms.ListBox
     Friend WithEvents m_menu As System.Windows.Forms.MenuStrip
     Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -26,7 +26,7 @@ Public Class Form1
     'ask to save unsaved changes before closing
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing stops only when the user picks Cancel in the save prompt.
-        If Not checkSaveSave() Then
+        If Not checkSave() Then
             e.Cancel = True
         End If
     End Sub
@@ -41,14 +41,14 @@ Public Class Form1
             Dim borderWidth = SystemInformation.FrameBorderSize.Width
             Dim capHeight = SystemInformation.CaptionHeight
             Dim fromBottom = capHeight + borderWidth
-            Dim top = m_groupBox.Top
+            Dim top = m_groupList.Top
             Dim wantedHeight = fromBottom + m_status.Bottom + top
             Me.Height = wantedHeight
         End If
     End Sub
 
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        Dim top = m_groupBox.Top
+        Dim top = m_groupList.Top
         ' The right margin is made equal to the list's top offset.
         m_dataGrid.Width = ClientRectangle.Right - top - m_dataGrid.Left
         m_description.Width = m_dataGrid.Right - m_description.Left
@@ -90,7 +90,7 @@ Public Class Form1
     Private Sub loadIni(ByVal fileName As String)
         ' Unsaved edits are offered for saving before anything is cleared. An empty name keeps the
         ' current contents.
-        If Not checkSaveSave() Then
+        If Not checkSave() Then
             Return
         End If
         If fileName = "" Then
@@ -101,7 +101,7 @@ Public Class Form1
         'close the datagrid, clear the list and reset loaded files
 
         m_dataGrid.Rows.Clear()
-        m_groupBox.Items.Clear()
+        m_groupList.Items.Clear()
         m_noGroup = New Group
         m_groups = New Dictionary(Of String, Group)
         m_tables = New Dictionary(Of String, Table)
@@ -173,7 +173,7 @@ Public Class Form1
                             If Not m_tables.ContainsKey(tableName) Then
                                 m_tables(tableName) = New Table
                                 m_tables(tableName).name = tableName
-                                m_groupBox.Items.Add(tableName)
+                                m_groupList.Items.Add(tableName)
                             End If
                             Dim tab = m_tables(tableName)
                             tab.addGroup(currentGroup)
@@ -182,7 +182,7 @@ Public Class Form1
                     End If
 
                     If Not parsedTable Then
-                        m_groupBox.Items.Add(groupName)
+                        m_groupList.Items.Add(groupName)
                     End If
                 ElseIf first = ";"c Then
                     'if first char is ; then comment
@@ -234,7 +234,7 @@ Public Class Form1
         If Not m_noGroup.isEmpty Then
             ' Inserted at index 0 after all other names. The selection handler relies on this
             ' position.
-            m_groupBox.Items.Insert(0, m_noGroupName)
+            m_groupList.Items.Insert(0, m_noGroupName)
         End If
 
         'load first group into datagrid,
@@ -243,7 +243,7 @@ Public Class Form1
             If m_noGroup.isEmpty Then
                 ' Selecting the first entry shows it as the list's selection handler does, table or
                 ' group.
-                m_groupBox.SelectedIndex = 0
+                m_groupList.SelectedIndex = 0
             Else
                 showGroup(m_noGroup)
             End If
@@ -316,18 +316,18 @@ ErrorHandler:
     End Sub
 
     'shows the group or table selected in the list
-    Private Sub m_groupBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_groupBox.SelectedIndexChanged
-        If m_groupBox.SelectedItem Is Nothing Then
+    Private Sub m_groupList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_groupList.SelectedIndexChanged
+        If m_groupList.SelectedItem Is Nothing Then
             Return
         End If
-        Dim groupName As String = m_groupBox.SelectedItem.ToString()
+        Dim groupName As String = m_groupList.SelectedItem.ToString()
         m_currentGroup = Nothing
         m_currentTable = Nothing
         ' Tables are checked first, because numbered groups are listed only under their table
         ' name.
         If m_tables.ContainsKey(groupName) Then
             showTable(groupName)
-        ElseIf m_groupBox.SelectedIndex = 0 And Not m_noGroup.isEmpty Then
+        ElseIf m_groupList.SelectedIndex = 0 And Not m_noGroup.isEmpty Then
             showGroup(m_noGroup)
         Else
             showGroup(groupName)
@@ -652,15 +652,15 @@ ErrorHandler:
 
         saveIni(m_iniFile)
         Dim selectedText As String = ""
-        If m_groupBox.SelectedItem IsNot Nothing Then
-            selectedText = m_groupBox.SelectedItem.ToString()
+        If m_groupList.SelectedItem IsNot Nothing Then
+            selectedText = m_groupList.SelectedItem.ToString()
         End If
 
         ' The file is reloaded from disk, then the list entry starting with the old text is
         ' selected again. -1 clears the selection.
         loadIni(m_iniFile)
 
-        m_groupBox.SelectedIndex = m_groupBox.FindString(selectedText)
+        m_groupList.SelectedIndex = m_groupList.FindString(selectedText)
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
@@ -669,7 +669,7 @@ ErrorHandler:
 
     'show a open file dialog and loads chosen inifile
     Private Sub OpenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenToolStripMenuItem.Click
-        If Not checkSaveSave() Then
+        If Not checkSave() Then
             Return
         End If
 
@@ -705,7 +705,7 @@ ErrorHandler:
     End Sub
 
     'inform the user that there are unsaved changes
-    Private Function checkSaveSave() As Boolean
+    Private Function checkSave() As Boolean
         ' An edit still open in the grid counts as a change before asking.
         m_dataGrid.EndEdit()
         If Not m_changed Then

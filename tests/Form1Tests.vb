@@ -50,7 +50,7 @@ Public Class Form1Tests
     End Sub
 
     Private Sub SelectEntry(ByVal entry As String)
-        m_form.m_groupBox.SelectedItem = entry
+        m_form.m_groupList.SelectedItem = entry
     End Sub
 
     ' Types the text into a cell and ends the edit, as clicking the cell, typing and Return do.
@@ -81,7 +81,7 @@ Public Class Form1Tests
     Public Sub StartListsSectionsAndShowsTheFirst()
         LoadText(Sample)
 
-        Assert.Equal({"General Settings", "Main", "Row", "Points"}, m_form.m_groupBox.Items.Cast(Of String).ToArray())
+        Assert.Equal({"General Settings", "Main", "Row", "Points"}, m_form.m_groupList.Items.Cast(Of String).ToArray())
         Assert.Equal({"top1", "top2"}, Column(0))
         Assert.Equal({"a", "b"}, Column(1))
         Assert.Equal("top comment", m_form.m_description.Text)
